@@ -91,6 +91,10 @@ namespace WinForm2
                 return _DataGrid1;
             }
         }
+        private System.Windows.Forms.Button _btnRead;
+        private System.Windows.Forms.DataGrid _DataGrid2;
+        private System.Windows.Forms.DataGrid _DataGrid1;
+        private System.ComponentModel.IContainer components;
 
         private void InitializeComponent()
         {
