@@ -19,6 +19,7 @@ namespace WinForm3
 		public Form1() 
 		{
 			InitializeComponent();
+			this.ActiveControl = this.btnRead;
 		}
 
 		#region Windows フォーム デザイナで生成されたコード 

@@ -10,6 +10,7 @@ namespace WinForm2
             // この呼び出しは Windows フォーム デザイナで必要です。
 
             InitializeComponent();
+            this.ActiveControl = this.btnRead;
         }
         protected override void Dispose(bool disposing)
         {

@@ -15,6 +15,7 @@ Public Class Form1
 
     'この呼び出しは Windows フォーム デザイナで必要です。
     InitializeComponent()
+    Me.ActiveControl = Me.btnRead
 
   End Sub
 
