@@ -11,16 +11,16 @@ Public Class Form1Test
     Dim server As Process = Process.Start(info)
     Try
       server.StandardOutput.ReadLine()
-      Dim form As New Form1()
-      form.Show()
-      CType(form.Controls.Find("btnRead", True)(0), Button).PerformClick()
-      Dim grid As DataGrid = form.Controls.Find("DataGrid1", True)(0)
+      Using form As New Form1()
+        form.Show()
+        CType(form.Controls.Find("btnRead", True)(0), Button).PerformClick()
+        Dim grid As DataGrid = form.Controls.Find("DataGrid1", True)(0)
 
-      Assert.AreEqual("authors", grid.DataMember)
-      Assert.AreEqual("「authors」テーブル", grid.CaptionText)
-      Assert.AreEqual(2, form.BindingContext(grid.DataSource, grid.DataMember).Count)
-      Assert.AreEqual("Hayashi", grid(1, 1))
-      form.Close()
+        Assert.AreEqual("authors", grid.DataMember)
+        Assert.AreEqual("「authors」テーブル", grid.CaptionText)
+        Assert.AreEqual(2, form.BindingContext(grid.DataSource, grid.DataMember).Count)
+        Assert.AreEqual("Hayashi", grid(1, 1))
+      End Using
     Finally
       server.Kill()
       server.WaitForExit()
