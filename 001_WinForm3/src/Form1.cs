@@ -339,52 +339,56 @@ namespace WinForm3
 			// XMLデータを扱うためのHTTPリクエストを発行し、XMLデータを受け取る
             xmlData = client.OpenRead("http://localhost/aspxsamples/smpl02c.aspx");
 
-            // "pubs" is only the data set's name. The table names come from the XML itself.
-            ds = new DataSet("pubs");   // データセットオブジェクトを定義
-            // The grids below bind by table name, so the XML must produce tables named "authors",
-            // "employee" and "table1". A missing name leaves that grid bound to a member that does
-            // not exist, and a missing "table1" throws in the loop.
-            ds.ReadXml(xmlData);        // xmlファイルによるデータセットの生成
+            try
+            {
+                // "pubs" is only the data set's name. The table names come from the XML itself.
+                ds = new DataSet("pubs");   // データセットオブジェクトを定義
+                // The grids below bind by table name, so the XML must produce tables named "authors",
+                // "employee" and "table1". A missing name leaves that grid bound to a member that does
+                // not exist, and a missing "table1" throws in the loop.
+                ds.ReadXml(xmlData);        // xmlファイルによるデータセットの生成
 
-            // DataGrid1を初期化 Tables[0]を表示
-            DataGrid1.DataSource = ds;
-            DataGrid1.DataMember = "authors";
-            DataGrid1.CaptionText = "「authors」テーブル";
-            // DataGrid2を初期化 Tables[1]を表示
-            DataGrid2.DataSource = ds;
-            DataGrid2.DataMember = "employee";
-            DataGrid2.CaptionText = "「employee」テーブル";
-            // DataGrid3を初期化 Tables[2]を表示
-            DataGrid3.DataSource = ds;
-            DataGrid3.DataMember = "table1";
-            DataGrid3.CaptionText = "「table1」テーブル";
+                // DataGrid1を初期化 Tables[0]を表示
+                DataGrid1.DataSource = ds;
+                DataGrid1.DataMember = "authors";
+                DataGrid1.CaptionText = "「authors」テーブル";
+                // DataGrid2を初期化 Tables[1]を表示
+                DataGrid2.DataSource = ds;
+                DataGrid2.DataMember = "employee";
+                DataGrid2.CaptionText = "「employee」テーブル";
+                // DataGrid3を初期化 Tables[2]を表示
+                DataGrid3.DataSource = ds;
+                DataGrid3.DataMember = "table1";
+                DataGrid3.CaptionText = "「table1」テーブル";
 
-            // 各フィールドの表示を変更することで、チェックボックスで制御してみる
-            for (i = 0; i <= (ds.Tables["table1"].Rows.Count-1); i++){
-                // Row i of "table1" drives the checkbox at position i, so only rows 0 to 2 have an
-                // effect and extra rows are ignored. A box is hidden when its field1 parses to
-                // zero; it is never made visible again, so one zero hides it for the rest of the
-                // form's life. A field1 that does not parse as a number throws here, before the
-                // stream is closed.
-                if(Microsoft.VisualBasic.CompilerServices.DoubleType.FromString(ds.Tables["table1"].Rows[i]["field1", System.Data.DataRowVersion.Current].ToString()) == 0.0){
-                    switch(i){                        
-                    case 0:
-                        CheckBox1.Visible = false;
-                        break;
+                // 各フィールドの表示を変更することで、チェックボックスで制御してみる
+                for (i = 0; i <= (ds.Tables["table1"].Rows.Count-1); i++){
+                    // Row i of "table1" drives the checkbox at position i, so only rows 0 to 2 have an
+                    // effect and extra rows are ignored. A box is hidden when its field1 parses to
+                    // zero; it is never made visible again, so one zero hides it for the rest of the
+                    // form's life. A field1 that does not parse as a number throws here.
+                    if(Microsoft.VisualBasic.CompilerServices.DoubleType.FromString(ds.Tables["table1"].Rows[i]["field1", System.Data.DataRowVersion.Current].ToString()) == 0.0){
+                        switch(i){                        
+                        case 0:
+                            CheckBox1.Visible = false;
+                            break;
 
-                    case 1:
-                        CheckBox2.Visible = false;
-                        break;
+                        case 1:
+                            CheckBox2.Visible = false;
+                            break;
 
-                    case 2:
-                        CheckBox3.Visible = false;
-                        break;
-                    }                    
+                        case 2:
+                            CheckBox3.Visible = false;
+                            break;
+                        }                    
+                    }
                 }
             }
-            // This is reached only when every step above succeeds; an exception earlier leaves the
-            // response stream open.
-            xmlData.Close();
+            finally
+            {
+                xmlData.Close();
+                client.Dispose();
+            }
         }        
 	}
 }

@@ -68,6 +68,7 @@ namespace WinForm2
             }
         }
 
+        [System.STAThread]
         public static void Main()
         {
             // Runs the message loop on this thread until the form closes.
@@ -162,40 +163,49 @@ namespace WinForm2
             //OpenRead については http://localhost に「データの集約」ページを作っています。
             sr = wc.OpenRead("http://localhost/aspxsamples/smpl02b.aspx");
 
-            //スキーマ付きで、複数テーブルからフィールドを抽出し、「pubs」というデータを作成
-            //Dataset は初期化が必要です。
-            ds = new System.Data.DataSet("pubs");
+            try
+            {
+                //スキーマ付きで、複数テーブルからフィールドを抽出し、「pubs」というデータを作成
+                //Dataset は初期化が必要です。
+                ds = new System.Data.DataSet("pubs");
 
-            //砂時計に変更
-            System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor;
+                //砂時計に変更
+                System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor;
 
-            //XML データを読み込みます
-            System.Xml.XmlReaderSettings settings = new System.Xml.XmlReaderSettings();
-            // A DOCTYPE in the response makes ReadXml throw instead of being processed, and with
-            // no resolver no outside entity or schema is fetched.
-            settings.DtdProcessing = System.Xml.DtdProcessing.Prohibit;
-            settings.XmlResolver = null;
-            // Reads the schema and data into the empty "pubs" set, so the tables named below exist
-            // only if the response defines them; a missing table shows no rows in that grid.
-            ds.ReadXml(System.Xml.XmlReader.Create(sr, settings));
+                //XML データを読み込みます
+                System.Xml.XmlReaderSettings settings = new System.Xml.XmlReaderSettings();
+                // A DOCTYPE in the response makes ReadXml throw instead of being processed, and with
+                // no resolver no outside entity or schema is fetched.
+                settings.DtdProcessing = System.Xml.DtdProcessing.Prohibit;
+                settings.XmlResolver = null;
+                // Reads the schema and data into the empty "pubs" set, so the tables named below exist
+                // only if the response defines them; a missing table shows no rows in that grid.
+                using (System.Xml.XmlReader reader = System.Xml.XmlReader.Create(sr, settings))
+                {
+                    ds.ReadXml(reader);
+                }
 
-            //DataGrid はまずデータソースをセットしてから、
-            //DataMember で表示するテーブルを指定します。
-            //このサンプルでは、親テーブルと子テーブルの２つを表示します。
-            DataGrid1.DataSource = ds;
-            // DataMember is set after DataSource, so the name is resolved against the loaded set;
-            // "authors" and "employee" must match table names in the response.
-            DataGrid1.DataMember = "authors";
-            DataGrid1.CaptionText = "「authors」テーブル";
+                //DataGrid はまずデータソースをセットしてから、
+                //DataMember で表示するテーブルを指定します。
+                //このサンプルでは、親テーブルと子テーブルの２つを表示します。
+                DataGrid1.DataSource = ds;
+                // DataMember is set after DataSource, so the name is resolved against the loaded set;
+                // "authors" and "employee" must match table names in the response.
+                DataGrid1.DataMember = "authors";
+                DataGrid1.CaptionText = "「authors」テーブル";
 
-            // Both grids bind the same DataSet, so each shows one of its tables from a single
-            // download.
-            DataGrid2.DataSource = ds;
-            DataGrid2.DataMember = "employee";
-            DataGrid2.CaptionText = "「employee」テーブル";
-
-            //最後に Stream オブジェクトを Close しておきます。
-            sr.Close();
+                // Both grids bind the same DataSet, so each shows one of its tables from a single
+                // download.
+                DataGrid2.DataSource = ds;
+                DataGrid2.DataMember = "employee";
+                DataGrid2.CaptionText = "「employee」テーブル";
+            }
+            finally
+            {
+                //最後に Stream オブジェクトを Close しておきます。
+                sr.Close();
+                wc.Dispose();
+            }
         }
     }
 }

@@ -28,16 +28,19 @@ Public Class Form1
     ' Blocks the UI thread until the server answers; throws WebException if unreachable.
     Dim str As Stream = dataClient.OpenRead("http://localhost/aspxsamples/smpl02.aspx")
 
-    Dim ds As New DataSet("authors")
-    ds.ReadXml(str)
+    Try
+      Dim ds As New DataSet("authors")
+      ds.ReadXml(str)
 
-    ' グリッドにデータを表示
-    DataGrid1.DataSource = ds
-    ' Must match a table name that ReadXml created from the XML elements.
-    DataGrid1.DataMember = "authors"
-    DataGrid1.CaptionText = "「authors」テーブル"
-
-    str.Close()
+      ' グリッドにデータを表示
+      DataGrid1.DataSource = ds
+      ' Must match a table name that ReadXml created from the XML elements.
+      DataGrid1.DataMember = "authors"
+      DataGrid1.CaptionText = "「authors」テーブル"
+    Finally
+      str.Close()
+      dataClient.Dispose()
+    End Try
 
   End Sub
 
