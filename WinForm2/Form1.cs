@@ -18,7 +18,7 @@ namespace WinForm2
             // base runs.
             if (disposing)
             {
-                if (!(components == null))
+                if (components != null)
                 {
                     components.Dispose();
                 }
@@ -148,8 +148,8 @@ namespace WinForm2
 
         private void btnRead_Click(object sender, System.EventArgs e)
         {
-            System.Data.DataSet ds = default(System.Data.DataSet);
-            System.IO.Stream sr = default(System.IO.Stream);
+            System.Data.DataSet ds;
+            System.IO.Stream sr;
             System.Net.WebClient wc = new System.Net.WebClient();
 
 
